@@ -1,0 +1,57 @@
+Partial Class Form4
+    Inherits System.Windows.Forms.Form
+
+    Friend WithEvents txtBestPhrase As TextBox
+    Friend WithEvents TextBox8 As TextBox
+    Friend WithEvents numChata As NumericUpDown
+    Friend WithEvents TextBox7 As TextBox
+    Friend WithEvents numDisplayTime As NumericUpDown
+    Friend WithEvents btnCloseForm3 As Button
+    Friend WithEvents btnMaximizeForm2 As Button
+    Friend WithEvents btnCloseForm2 As Button
+    Friend WithEvents btnMaximizeForm3 As Button
+    Friend WithEvents 読上げ選択 As Panel
+    Friend WithEvents TextBox6 As TextBox
+    Friend WithEvents rbSpeakOff As RadioButton
+    Friend WithEvents rbWindows As RadioButton
+    Friend WithEvents rbBouyomi As RadioButton
+    Friend WithEvents txtPhrase As TextBox
+    Friend WithEvents btnApply As Button
+    Friend WithEvents Panel5 As Panel
+    Friend WithEvents btnChangeEffectFont As Button
+    Friend WithEvents TabControl1 As TabControl
+    Friend WithEvents TabPage1 As TabPage
+    Friend WithEvents TabPage2 As TabPage
+    Friend WithEvents txtP2Cancel As TextBox
+    Friend WithEvents txtP2Add As TextBox
+    Friend WithEvents txtP1Cancel As TextBox
+    Friend WithEvents txtP1Add As TextBox
+    Friend WithEvents txtDQ As TextBox
+    Friend WithEvents txtTentou As TextBox
+    Friend WithEvents txtStop As TextBox
+    Friend WithEvents txtStart As TextBox
+    Friend WithEvents Label1 As Label
+    Friend WithEvents Label8 As Label
+    Friend WithEvents Label7 As Label
+    Friend WithEvents Label6 As Label
+    Friend WithEvents Label5 As Label
+    Friend WithEvents Label4 As Label
+    Friend WithEvents Label3 As Label
+    Friend WithEvents Label2 As Label
+    Friend WithEvents btnSaveKeys As Button
+    Friend WithEvents btnDefo As Button
+    Friend WithEvents chkInvertImage As CheckBox
+    Friend WithEvents Panel6 As Panel
+    Public WithEvents btnOpenForm2 As Button
+    Public WithEvents btnOpenForm3 As Button
+    Friend WithEvents Panel7 As Panel
+    Friend WithEvents txtFlyingPhrase As TextBox
+    Friend WithEvents txtDQPhrase As TextBox
+    Friend WithEvents chkSyncDQ As CheckBox
+    Friend WithEvents btnChangeFlyingFont As Button
+    Friend WithEvents btnChangeDQFont As Button
+    Friend WithEvents chkSEEnabled As CheckBox
+    Friend WithEvents chkShowAlways As CheckBox
+    Friend WithEvents picPreview As PictureBox
+    Friend WithEvents chkSelectImage As CheckBox
+End Class
