@@ -39,7 +39,7 @@ Partial Public Class Form1
         currentConfig = AppConfig.Load()
 
         ' ★ファイルが存在しない場合の特別処理（初回起動時）のみ
-        Dim exePath = IO.Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "appconfig.xml")
+        Dim exePath = FileName
         ' A missing file marks the first start. Save below creates it, so later starts skip these
         ' defaults.
         If Not IO.File.Exists(exePath) Then

@@ -27,8 +27,6 @@ Partial Public Class Form1
 
     '起動、終了処理UI
 
-    Private Declare Function SendMessage Lib "user32.dll" (ByVal hWnd As IntPtr, ByVal Msg As Integer, ByVal wParam As Integer, ByVal lParam As Integer) As Integer
-
     Private Sub hyoujiTimer_Tick(sender As Object, e As EventArgs) Handles hyoujiTimer.Tick
         hyoujiTimer.Stop()
         isShowingResult = False

@@ -526,7 +526,7 @@ Partial Public Class Form4
     ''' <summary>
     ''' Builds and returns a new bitmap; the argument is only read.
     ''' </summary>
-    Private Function InvertBitmap(originalBmp As Bitmap) As Bitmap
+    Public Shared Function InvertBitmap(originalBmp As Bitmap) As Bitmap
         ' Redrawing into a fresh 32bppArgb bitmap fixes the memory layout at 4 bytes per pixel (B,
         ' G, R, A) whatever the source format, which the Step 4 loop below depends on.
         Dim result As New Bitmap(originalBmp.Width, originalBmp.Height, Imaging.PixelFormat.Format32bppArgb)
