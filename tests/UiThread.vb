@@ -6,6 +6,7 @@ Imports System.Threading
 ''' </summary>
 Public Module UiThread
     Private ReadOnly marshal As Control = StartUiThread()
+    Private current As Form1
 
     Private Function StartUiThread() As Control
         Dim ready As New ManualResetEventSlim()
@@ -51,11 +52,48 @@ Public Module UiThread
         PumpUntil(Function() False, ms)
     End Sub
 
+    ''' <summary>
+    ''' Answers the modal dialogs that the job opens next, in order: each answer is given the
+    ''' dialog's form and closes it.
+    ''' </summary>
+    Public Sub AnswerDialogs(ParamArray answers As Action(Of Form)())
+        Dim queue As New Queue(Of Action(Of Form))(answers)
+        Dim answered As Form = Nothing
+        Dim t As New Windows.Forms.Timer With {.Interval = 50}
+        AddHandler t.Tick, Sub()
+                               Dim d = Application.OpenForms.Cast(Of Form)().LastOrDefault(Function(x) x.Modal AndAlso x.Visible)
+                               If d Is Nothing OrElse d Is answered Then Return
+                               answered = d
+                               queue.Dequeue()(d)
+                               If queue.Count = 0 Then t.Stop()
+                           End Sub
+        t.Start()
+    End Sub
+
+    Public Function Answer(result As DialogResult) As Action(Of Form)
+        Return Sub(d) d.DialogResult = result
+    End Function
+
+    ''' <summary>Raises a control's protected On... event method, as the user's action would.</summary>
+    Public Sub Raise(target As Control, onMethod As String, args As EventArgs)
+        target.GetType().GetMethod(onMethod, Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance,
+                                   Nothing, {args.GetType()}, Nothing).Invoke(target, {args})
+    End Sub
+
     ''' <summary>The program's main window, made fresh from the default settings and shown.</summary>
     Public Function NewMainForm() As Form1
+        If current IsNot Nothing Then
+            ' The program has one main window for its life; stop the last one's timers before it goes.
+            For Each fld In GetType(Form1).GetFields(Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance)
+                Dim t = TryCast(fld.GetValue(current), Windows.Forms.Timer)
+                If t IsNot Nothing Then t.Stop()
+            Next
+            If current.frm2 IsNot Nothing Then current.frm2.Close()
+        End If
         My.MyProject.Forms.Form1 = Nothing
         IO.File.Delete("appconfig.xml")
         Dim f = My.MyProject.Forms.Form1
+        current = f
         f.Show()
         Pump(100)
         Return f
