@@ -7,6 +7,7 @@ Imports System.Threading
 Public Module UiThread
     Private ReadOnly marshal As Control = StartUiThread()
     Private current As Form1
+    Private ReadOnly answering As New List(Of Windows.Forms.Timer)
 
     Private Function StartUiThread() As Control
         Dim ready As New ManualResetEventSlim()
@@ -67,6 +68,7 @@ Public Module UiThread
                                queue.Dequeue()(d)
                                If queue.Count = 0 Then t.Stop()
                            End Sub
+        answering.Add(t)
         t.Start()
     End Sub
 
@@ -82,6 +84,7 @@ Public Module UiThread
 
     ''' <summary>The program's main window, made fresh from the default settings and shown.</summary>
     Public Function NewMainForm() As Form1
+        answering.ForEach(Sub(t) t.Stop())
         If current IsNot Nothing Then
             ' The program has one main window for its life; stop the last one's timers before it goes.
             For Each fld In GetType(Form1).GetFields(Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance)
