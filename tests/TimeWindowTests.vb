@@ -1,0 +1,34 @@
+Public Class TimeWindowTests
+    Private Shared Function Shown(w As Form2, field As String) As Object
+        Return GetType(Form2).GetField(field, Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(w)
+    End Function
+
+    <Fact>
+    Public Sub TimeWindowFollowsTheRunHoldsTheResultAndClosesFromTheSettings()
+        UiThread.Run(Sub()
+                         Dim f = NewMainForm()
+                         f.currentConfig.ChataTimeSec = 0
+                         f.btnForm2.PerformClick()
+                         Dim w = f.frm2
+                         f.btnStart.PerformClick()
+                         f.btnP1_Add.PerformClick()
+                         Pump(300)
+                         Assert.Matches("^0\.[1-9]", Shown(w, "_timeText"))
+                         f.btnStop.PerformClick()
+                         Pump(200)
+                         Assert.Equal(f.lblMainDisplay.Text, Shown(w, "_timeText"))
+                         Assert.Equal("ベストレコード!", Shown(w, "_effectText"))
+                         Assert.Equal(1, Shown(w, "_p1Count"))
+                         f.btnDisqualified.PerformClick()
+                         Assert.True(CBool(Shown(w, "_isDQMode")))
+                         Assert.Equal("ミスコース", Shown(w, "_effectText"))
+
+                         f.btnOpenConfig.PerformClick()
+                         Dim s = Application.OpenForms.OfType(Of Form4)().Last()
+                         s.btnCloseForm2.PerformClick()
+                         Assert.True(w.IsDisposed)
+                         Assert.Null(f.frm2)
+                         s.Close()
+                     End Sub)
+    End Sub
+End Class
