@@ -8,7 +8,7 @@ Public Class RunTests
         Return f
     End Function
 
-    Private Shared Sub WaitResultEnd(f As Form1)
+    Private Shared Sub WaitResultEnd()
         Pump(500)
     End Sub
 
@@ -27,7 +27,7 @@ Public Class RunTests
                          Assert.Equal("BEST TIME: 0:0" & shown, f.lblBestDisplay.Text)
                          Assert.Equal("SPLIT TIME: 0:00.000", f.lblBestSplit.Text)
                          Assert.Equal("12", f.lblBestCarNo.Text)
-                         WaitResultEnd(f)
+                         WaitResultEnd()
                          f.txtZekken.Text = "13"
                          f.btnStart.PerformClick()
                          f.btnP2_Add.PerformClick()
@@ -72,7 +72,7 @@ Public Class RunTests
                          f.btnStop.PerformClick()
                          Assert.Contains(",タイム: ミスコース ,", f.lstHistory.Items(0).ToString())
                          Assert.Equal("BEST TIME: -:--.---", f.lblBestDisplay.Text)
-                         WaitResultEnd(f)
+                         WaitResultEnd()
                          f.btnStart.PerformClick()
                          Pump(100)
                          f.btnStop.PerformClick()
@@ -138,7 +138,7 @@ Public Class RunTests
                          Assert.Equal("TARGET SPLIT", diff.GetValue(f.frm2))
                          f.btnStop.PerformClick()
                          Assert.Matches("^SPLIT TIME: 0:00\.[1-9]", f.lblBestSplit.Text)
-                         WaitResultEnd(f)
+                         WaitResultEnd()
                          f.btnStart.PerformClick()
                          Pump(50)
                          f.btnSplit.PerformClick()
