@@ -49,4 +49,41 @@ Public Class SettingsTests
         IO.File.Delete("appconfig.xml")
         Assert.Equal(Keys.Space, AppConfig.Load().StartKey)
     End Sub
+    Private Shared Sub PressOK(dialog As Form)
+        dialog.Controls.OfType(Of Button)().First(Function(b) b.Text = "OK").PerformClick()
+    End Sub
+
+    <Fact>
+    Public Sub FontAndColourChosenInTheDialogsAreKept()
+        UiThread.Run(Sub()
+                         Dim f = NewMainForm()
+                         f.btnOpenConfig.PerformClick()
+                         Dim s = Application.OpenForms.OfType(Of Form4)().Last()
+                         Dim chosen As String = Nothing
+                         AnswerDialogs(Sub(d)
+                                           Dim families = d.Controls.OfType(Of ListBox)().First(Function(l) FontFamily.Families.Any(Function(ff) ff.Name = l.Text))
+                                           families.SelectedItem = families.Items.Cast(Of Object)().First(Function(o) o.ToString() <> families.Text)
+                                           chosen = families.SelectedItem.ToString()
+                                           PressOK(d)
+                                       End Sub,
+                                       Sub(d)
+                                           Dim swatches = d.Controls.OfType(Of Control)().First(Function(c) c.GetType().Name = "BaseColorControl")
+                                           Raise(swatches.Controls(20), "OnClick", EventArgs.Empty)
+                                           PressOK(d)
+                                       End Sub)
+                         s.btnChangeEffectFont.PerformClick()
+                         Dim colour = f.currentConfig.EffectFontColor
+                         Assert.NotEqual(Color.Pink.ToArgb(), colour)
+                         Assert.Equal({chosen, colour.ToString()}, {s.txtBestPhrase.Font.Name, s.txtBestPhrase.ForeColor.ToArgb().ToString()})
+
+                         AnswerDialogs(AddressOf PressOK, Answer(DialogResult.Cancel))
+                         s.btnChangeDQFont.PerformClick()
+                         Assert.Equal(Color.Red.ToArgb(), f.currentConfig.DQFontColor)
+                         Assert.Equal(Color.Red.ToArgb(), s.txtDQPhrase.ForeColor.ToArgb())
+
+                         s.btnApply.PerformClick()
+                         Dim saved = AppConfig.Load()
+                         Assert.Equal({chosen, colour.ToString()}, {saved.EffectFontName, saved.EffectFontColor.ToString()})
+                     End Sub)
+    End Sub
 End Class

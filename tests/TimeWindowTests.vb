@@ -25,6 +25,10 @@ Public Class TimeWindowTests
 
                          f.btnOpenConfig.PerformClick()
                          Dim s = Application.OpenForms.OfType(Of Form4)().Last()
+                         s.btnMaximizeForm2.PerformClick()
+                         Assert.True(PumpUntil(Function() w.WindowState = FormWindowState.Maximized))
+                         s.btnMaximizeForm2.PerformClick()
+                         Assert.True(PumpUntil(Function() w.WindowState = FormWindowState.Normal))
                          s.btnCloseForm2.PerformClick()
                          Assert.True(w.IsDisposed)
                          Assert.Null(f.frm2)

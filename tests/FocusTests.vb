@@ -1,0 +1,24 @@
+Public Class FocusTests
+    <Fact>
+    Public Sub LosingFocusShowsTheAlertAndComingBackClearsTheBib()
+        UiThread.Run(Sub()
+                         Dim f = NewMainForm()
+                         Dim alert = Function() TryCast(GetType(Form1).GetField("pnlFocusAlert", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(f), Panel)
+                         Assert.True(PumpUntil(Function() Form.ActiveForm Is f))
+                         f.btnOpenConfig.PerformClick()
+                         Dim s = Application.OpenForms.OfType(Of Form4)().Last()
+                         Assert.True(PumpUntil(Function() Form.ActiveForm Is s))
+                         Assert.True(alert() Is Nothing OrElse Not alert().Visible)
+                         s.Close()
+                         Assert.True(PumpUntil(Function() Form.ActiveForm Is f))
+
+                         f.txtZekken.Text = "7"
+                         f.btnForm2.PerformClick()
+                         f.frm2.Activate()
+                         Assert.True(PumpUntil(Function() alert() IsNot Nothing AndAlso alert().Visible))
+                         f.Activate()
+                         Assert.True(PumpUntil(Function() Not alert().Visible))
+                         Assert.Equal("", f.txtZekken.Text)
+                     End Sub)
+    End Sub
+End Class
