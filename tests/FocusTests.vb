@@ -3,7 +3,7 @@ Public Class FocusTests
     Public Sub LosingFocusShowsTheAlertAndComingBackClearsTheBib()
         UiThread.Run(Sub()
                          Dim f = NewMainForm()
-                         Dim alert = Function() TryCast(GetType(Form1).GetField("pnlFocusAlert", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(f), Panel)
+                         Dim alert = Function() TryCast(FieldOf(f, "pnlFocusAlert"), Panel)
                          Assert.True(PumpUntil(Function() Form.ActiveForm Is f))
                          f.btnOpenConfig.PerformClick()
                          Dim s = Application.OpenForms.OfType(Of Form4)().Last()

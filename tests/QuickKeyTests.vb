@@ -24,7 +24,7 @@ Public Class QuickKeyTests
                          ClickHolding("ctrl", Keys.Control, f.btnStart)
                          Assert.Equal("START( F5 )", f.btnStart.Text)
                          Assert.Equal(Keys.F5, AppConfig.Load().StartKey)
-                         Dim sw = CType(GetType(Form1).GetField("sw", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(f), Stopwatch)
+                         Dim sw = CType(FieldOf(f, "sw"), Stopwatch)
                          Assert.False(sw.IsRunning)
 
                          AnswerDialogs(Sub(d) d.Close())

@@ -49,6 +49,7 @@ Public Class SettingsTests
         IO.File.Delete("appconfig.xml")
         Assert.Equal(Keys.Space, AppConfig.Load().StartKey)
     End Sub
+
     Private Shared Sub PressOK(dialog As Form)
         dialog.Controls.OfType(Of Button)().First(Function(b) b.Text = "OK").PerformClick()
     End Sub

@@ -1,8 +1,4 @@
 Public Class TimeWindowTests
-    Private Shared Function Shown(w As Form2, field As String) As Object
-        Return GetType(Form2).GetField(field, Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(w)
-    End Function
-
     <Fact>
     Public Sub TimeWindowFollowsTheRunHoldsTheResultAndClosesFromTheSettings()
         UiThread.Run(Sub()
@@ -13,15 +9,15 @@ Public Class TimeWindowTests
                          f.btnStart.PerformClick()
                          f.btnP1_Add.PerformClick()
                          Pump(300)
-                         Assert.Matches("^0\.[1-9]", Shown(w, "_timeText"))
+                         Assert.Matches("^0\.[1-9]", FieldOf(w, "_timeText"))
                          f.btnStop.PerformClick()
                          Pump(200)
-                         Assert.Equal(f.lblMainDisplay.Text, Shown(w, "_timeText"))
-                         Assert.Equal("ベストレコード!", Shown(w, "_effectText"))
-                         Assert.Equal(1, Shown(w, "_p1Count"))
+                         Assert.Equal(f.lblMainDisplay.Text, FieldOf(w, "_timeText"))
+                         Assert.Equal("ベストレコード!", FieldOf(w, "_effectText"))
+                         Assert.Equal(1, FieldOf(w, "_p1Count"))
                          f.btnDisqualified.PerformClick()
-                         Assert.True(CBool(Shown(w, "_isDQMode")))
-                         Assert.Equal("ミスコース", Shown(w, "_effectText"))
+                         Assert.True(CBool(FieldOf(w, "_isDQMode")))
+                         Assert.Equal("ミスコース", FieldOf(w, "_effectText"))
 
                          f.btnOpenConfig.PerformClick()
                          Dim s = Application.OpenForms.OfType(Of Form4)().Last()

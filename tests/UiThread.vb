@@ -82,6 +82,11 @@ Public Module UiThread
                                    Nothing, {args.GetType()}, Nothing).Invoke(target, {args})
     End Sub
 
+    ''' <summary>Reads a form's private field, where a job keeps what it shows.</summary>
+    Public Function FieldOf(target As Object, name As String) As Object
+        Return target.GetType().GetField(name, Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(target)
+    End Function
+
     ''' <summary>The program's main window, made fresh from the default settings and shown.</summary>
     Public Function NewMainForm() As Form1
         answering.ForEach(Sub(t) t.Stop())
