@@ -198,6 +198,7 @@ Partial Class Form1
         '
         'lstHistory
         '
+        Me.lstHistory.BackColor = System.Drawing.SystemColors.Window
         Me.lstHistory.BorderStyle = System.Windows.Forms.BorderStyle.FixedSingle
         Me.lstHistory.FormattingEnabled = True
         Me.lstHistory.Location = New System.Drawing.Point(180, 359)

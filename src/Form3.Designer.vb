@@ -117,7 +117,7 @@ Partial Class Form3
 
     End Sub
 
-    Friend WithEvents picBackground As PictureBox
+    Friend picBackground As PictureBox
     Friend WithEvents pnlRed0 As Panel
     Friend WithEvents pnlRed1 As Panel
     Friend WithEvents pnlRed2 As Panel

@@ -33,26 +33,57 @@ Public Class SignalTests
                      End Sub)
     End Sub
 
+    ''' <summary>A course image whose pixel (0, 0) is (10, 20, 30).</summary>
+    Private Shared Function CourseImageFile() As String
+        Dim path = IO.Path.GetTempFileName() & ".png"
+        Using bmp As New Bitmap(2, 2)
+            bmp.SetPixel(0, 0, Color.FromArgb(10, 20, 30))
+            bmp.Save(path, Imaging.ImageFormat.Png)
+        End Using
+        Return path
+    End Function
+
+    Private Shared Function PixelOf(pic As PictureBox) As Integer()
+        Dim px = CType(pic.Image, Bitmap).GetPixel(0, 0)
+        Return {px.R, px.G, px.B}
+    End Function
+
     <Fact>
     Public Sub CourseImageIsShownAndInverted()
         UiThread.Run(Sub()
-                         Dim path = IO.Path.GetTempFileName() & ".png"
-                         Using bmp As New Bitmap(2, 2)
-                             bmp.SetPixel(0, 0, Color.FromArgb(10, 20, 30))
-                             bmp.Save(path, Imaging.ImageFormat.Png)
-                         End Using
+                         Dim path = CourseImageFile()
                          Dim f = NewMainForm()
                          f.currentConfig.CourseImagePath = path
                          f.btnForm3.PerformClick()
-                         Dim px = CType(f.frm3.picBackground.Image, Bitmap).GetPixel(0, 0)
-                         Assert.Equal({10, 20, 30}, {CInt(px.R), CInt(px.G), CInt(px.B)})
+                         Assert.Equal({10, 20, 30}, PixelOf(f.frm3.picBackground))
                          f.currentConfig.InvertCourseImage = True
                          f.ApplyConfigToUI()
-                         px = CType(f.frm3.picBackground.Image, Bitmap).GetPixel(0, 0)
-                         Assert.Equal({245, 235, 225}, {CInt(px.R), CInt(px.G), CInt(px.B)})
+                         Assert.Equal({245, 235, 225}, PixelOf(f.frm3.picBackground))
                          f.currentConfig.CourseImagePath = ""
                          f.ApplyConfigToUI()
                          Assert.Null(f.frm3.picBackground.Image)
+                     End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub CourseImageChosenInTheSettingsReachesTheOpenSignalWindowBeforeSave()
+        UiThread.Run(Sub()
+                         Dim path = CourseImageFile()
+                         Dim f = NewMainForm()
+                         f.btnForm3.PerformClick()
+                         Assert.Null(f.frm3.picBackground.Image)
+                         f.btnOpenConfig.PerformClick()
+                         Dim s = Application.OpenForms.OfType(Of Form4)().Last()
+                         ' Mono's file dialog: the file name box is its last plain ComboBox.
+                         AnswerDialogs(Sub(d)
+                                           d.Controls.OfType(Of ComboBox)().Last(Function(c) c.GetType() Is GetType(ComboBox)).Text = path
+                                           d.Controls.OfType(Of Button)().First(Function(b) b.Text = "Open").PerformClick()
+                                       End Sub)
+                         s.chkSelectImage.Checked = True
+                         Assert.Equal({10, 20, 30}, PixelOf(f.frm3.picBackground))
+                         s.chkInvertImage.Checked = True
+                         Assert.Equal({245, 235, 225}, PixelOf(f.frm3.picBackground))
+                         s.Close()
                      End Sub)
     End Sub
 End Class

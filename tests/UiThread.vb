@@ -97,6 +97,7 @@ Public Module UiThread
                 If t IsNot Nothing Then t.Stop()
             Next
             If current.frm2 IsNot Nothing Then current.frm2.Close()
+            If current.frm3 IsNot Nothing Then current.frm3.Close()
         End If
         My.MyProject.Forms.Form1 = Nothing
         IO.File.Delete("appconfig.xml")
