@@ -75,8 +75,13 @@ Public Class HistoryTests
                              IO.File.Delete(old)
                          Next
                          Dim lines = f.lstHistory.Items.Cast(Of Object).Select(Function(i) i.ToString()).ToArray()
-                         ' Mono's save dialog takes its Save button, with the name the program offers.
-                         AnswerDialogs(Sub(d) d.Controls.OfType(Of Button)().First(Function(b) b.Text = "Save").PerformClick(),
+                         ' Mono's save dialog opens in the folder it used last, so the name the program
+                         ' offers is given this folder, then its Save button is taken.
+                         AnswerDialogs(Sub(d)
+                                           Dim name = d.Controls.OfType(Of ComboBox)().Last(Function(c) c.GetType() Is GetType(ComboBox))
+                                           name.Text = IO.Path.GetFullPath(name.Text)
+                                           d.Controls.OfType(Of Button)().First(Function(b) b.Text = "Save").PerformClick()
+                                       End Sub,
                                        Answer(DialogResult.OK), Answer(DialogResult.Yes))
                          f.btnSaveCSV.PerformClick()
                          Dim saved = IO.Directory.GetFiles(".", "LapLog_*.csv").Single()
