@@ -78,8 +78,7 @@ Public Class HistoryTests
                          ' Mono's save dialog opens in the folder it used last, so the name the program
                          ' offers is given this folder, then its Save button is taken.
                          AnswerDialogs(Sub(d)
-                                           Dim name = d.Controls.OfType(Of ComboBox)().Last(Function(c) c.GetType() Is GetType(ComboBox))
-                                           name.Text = IO.Path.GetFullPath(name.Text)
+                                           FileNameBox(d).Text = IO.Path.GetFullPath(FileNameBox(d).Text)
                                            d.Controls.OfType(Of Button)().First(Function(b) b.Text = "Save").PerformClick()
                                        End Sub,
                                        Answer(DialogResult.OK), Answer(DialogResult.Yes))

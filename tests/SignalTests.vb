@@ -74,9 +74,8 @@ Public Class SignalTests
                          Assert.Null(f.frm3.picBackground.Image)
                          f.btnOpenConfig.PerformClick()
                          Dim s = Application.OpenForms.OfType(Of Form4)().Last()
-                         ' Mono's file dialog: the file name box is its last plain ComboBox.
                          AnswerDialogs(Sub(d)
-                                           d.Controls.OfType(Of ComboBox)().Last(Function(c) c.GetType() Is GetType(ComboBox)).Text = path
+                                           FileNameBox(d).Text = path
                                            d.Controls.OfType(Of Button)().First(Function(b) b.Text = "Open").PerformClick()
                                        End Sub)
                          s.chkSelectImage.Checked = True

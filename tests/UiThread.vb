@@ -76,6 +76,11 @@ Public Module UiThread
         Return Sub(d) d.DialogResult = result
     End Function
 
+    ''' <summary>The file name box of Mono's file dialog: its last plain ComboBox.</summary>
+    Public Function FileNameBox(dialog As Form) As ComboBox
+        Return dialog.Controls.OfType(Of ComboBox)().Last(Function(c) c.GetType() Is GetType(ComboBox))
+    End Function
+
     ''' <summary>Raises a control's protected On... event method, as the user's action would.</summary>
     Public Sub Raise(target As Control, onMethod As String, args As EventArgs)
         target.GetType().GetMethod(onMethod, Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance,
