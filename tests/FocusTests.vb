@@ -8,6 +8,8 @@ Public Class FocusTests
                          f.btnOpenConfig.PerformClick()
                          Dim s = Application.OpenForms.OfType(Of Form4)().Last()
                          Assert.True(PumpUntil(Function() Form.ActiveForm Is s))
+                         Raise(f, "OnActivated", EventArgs.Empty)
+                         Raise(f, "OnDeactivate", EventArgs.Empty)
                          Assert.True(alert() Is Nothing OrElse Not alert().Visible)
                          s.Close()
                          Assert.True(PumpUntil(Function() Form.ActiveForm Is f))
