@@ -17,8 +17,12 @@ Public Class FocusTests
                          f.txtZekken.Text = "7"
                          f.btnForm2.PerformClick()
                          f.frm2.Activate()
+                         Assert.True(PumpUntil(Function() Form.ActiveForm Is f.frm2))
+                         Raise(f, "OnDeactivate", EventArgs.Empty)
                          Assert.True(PumpUntil(Function() alert() IsNot Nothing AndAlso alert().Visible))
                          f.Activate()
+                         Assert.True(PumpUntil(Function() Form.ActiveForm Is f))
+                         Raise(f, "OnActivated", EventArgs.Empty)
                          Assert.True(PumpUntil(Function() Not alert().Visible))
                          Assert.Equal("", f.txtZekken.Text)
                      End Sub)
