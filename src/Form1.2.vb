@@ -91,10 +91,9 @@ Partial Public Class Form1
 
         Try
             Dim fontData As Byte() = My.Resources.Resource1.MyCutomFont
-            Dim fontPtr As IntPtr = Runtime.InteropServices.Marshal.AllocCoTaskMem(fontData.Length)
+            fontPtr = Runtime.InteropServices.Marshal.AllocCoTaskMem(fontData.Length)
             Runtime.InteropServices.Marshal.Copy(fontData, 0, fontPtr, fontData.Length)
             pfc.AddMemoryFont(fontPtr, fontData.Length)
-            Runtime.InteropServices.Marshal.FreeCoTaskMem(fontPtr)
             ' If the resource can't be loaded, customFontFamily stays Nothing and the label keeps
             ' its designer font.
             customFontFamily = pfc.Families(0)

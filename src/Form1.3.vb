@@ -558,15 +558,15 @@ Partial Public Class Form1
     End Sub
 
     ''' <summary>
-    ''' The body is skipped only when both stopwatches run, so no more than two runners are timed at
-    ''' once.
+    ''' The body is skipped when sw2 runs while sw runs or its result is shown, so no more than two
+    ''' runners are timed at once.
     ''' </summary>
     Public Sub StartMeasure()
         ' 重複呼び出しの防止
 
         ' もし既に計測中なら、何もしない（チャタリング防止）
         ' ショーオンリーストップモードの場合、停止中でも sw.IsRunning を正しく反映
-        If Not sw.IsRunning OrElse Not sw2.IsRunning Then
+        If (Not sw.IsRunning AndAlso Not isShowingResult) OrElse Not sw2.IsRunning Then
             '描画停止条件
             '描画処理の軽減
             isJustSwapped = True
@@ -671,11 +671,13 @@ Partial Public Class Form1
             Else
                 ' The stop button has its own chatter window, separate from the start button's.
                 swChataStop.Restart()
-                sw.Stop()
                 ' In modes 0 and 1 the result goes through StopOverlapMeasure. In other modes a
                 ' false start is not stopped here.
                 If currentConfig.MeasureModeIndex <= 1 Then
                     ' オーバーラップモード(0,1)
+                    ' With the last result still shown, this stop is the next runner's finish.
+                    If Not sw.IsRunning Then PromoteNextRunner()
+                    sw.Stop()
                     StopOverlapMeasure()
                 Else
                     If Not isFoulStart Then
@@ -745,9 +747,6 @@ Partial Public Class Form1
             ' Both counts must be whole numbers. If the touch count fails, the fall prompt is not
             ' shown.
             If Integer.TryParse(InputBox("タッチ(P1)回数を修正:", "修正", oldTouch), newP1) AndAlso Integer.TryParse(InputBox("転倒(P2)回数を修正:", "修正", oldFall), newP2) Then
-                p1Count = newP1
-                p2Count = newP2
-
                 UpdatePenaltyDisplay()
                 Try
                     'ペナルティ更新前に「補正前」の時間を抽出して保持しておく

@@ -115,7 +115,10 @@ Partial Public Class Form1
     End Sub
     Private Sub UpdatePenaltyDisplay()
         ' Panels are rebuilt from scratch on every call, so the number of icons always equals the
-        ' current count.
+        ' current count. The old icons are disposed, so their handles don't pile up.
+        For Each pnl In {flowP1Icons, flowP2Icons, flowP1NextIcons, flowP2NextIcons}
+            For Each oldIcon In pnl.Controls.OfType(Of Control)().ToList() : oldIcon.Dispose() : Next
+        Next
         flowP1Icons.Controls.Clear()
         flowP2Icons.Controls.Clear()
         ' During a result, the large icons come from the stored record and not the live counters;
@@ -497,6 +500,11 @@ Partial Public Class Form1
     ''' </summary>
     Private Sub Form1_FormClosing(sender As Object, e As FormClosingEventArgs) Handles Me.FormClosing
         SaveAppConfig()
+    End Sub
+
+    Private Sub Form1_FormClosed(sender As Object, e As FormClosedEventArgs) Handles Me.FormClosed
+        ' フォントの使用が終わってからメモリを解放
+        Runtime.InteropServices.Marshal.FreeCoTaskMem(fontPtr)
     End Sub
 
     Private Sub btnOpenConfig_Click(sender As Object, e As EventArgs) Handles btnOpenConfig.Click

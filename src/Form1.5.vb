@@ -114,7 +114,7 @@ Partial Public Class Form1
 
         ' Form2表示
         If frm2 IsNot Nothing AndAlso Not frm2.IsDisposed Then
-            frm2.ShowSplitEffect(tempSplit.ToString("s\.fff"), diffText, diffColor)
+            frm2.ShowSplitEffect(GetFormattedTime(tempSplit), diffText, diffColor)
         End If
     End Sub
 
@@ -208,10 +208,13 @@ Partial Public Class Form1
         frm3.ShowReadyText(True) ' 待機文字を表示
 
         ' 2秒待機
+        readyWaitCount += 1
+        Dim thisWait As Integer = readyWaitCount
         Await Task.Delay(2000)
 
         ' 3. 待機(キャンセル)されていなければシグナル開始
-        If isWaitingReady Then
+        ' A wait that was cancelled and replaced by a newer press does not start the signal.
+        If isWaitingReady AndAlso thisWait = readyWaitCount Then
             ' The signal window may have been closed during the 2-second wait, so it is checked
             ' again.
             If frm3 Is Nothing OrElse frm3.IsDisposed Then

@@ -91,6 +91,7 @@ Partial Public Class Form1
 
     'まだスタートを続けていいか（事前か本番化）
     Private isWaitingReady As Boolean = False
+    Private readyWaitCount As Integer = 0 ' 待機の回数（古い待機を見分ける）
     Private isWaitingForGo As Boolean = False
 
     'P1,P2のカウント用
@@ -140,6 +141,9 @@ Partial Public Class Form1
     ''' disposed. This is why it is kept as a field for the life of the form.
     ''' </summary>
     Private pfc As New Drawing.Text.PrivateFontCollection() ' ★追加：フォント管理用
+    ' The font data added to pfc must stay in memory while the font is used; it is freed when the
+    ' form has closed.
+    Private fontPtr As IntPtr
 
     '自国故に持つ
     Private signalStep As Integer = 0 '自キー処理用

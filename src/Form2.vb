@@ -21,6 +21,7 @@ Public Class Form2
     Private _p2Scales As New List(Of Single)
 
     Private _flashVisible As Boolean = True
+    Private _effectCount As Integer = 0 ' 演出の回数（古い消去を見分ける）
     Private _measuringFlash As Boolean = True
     Private WithEvents tmrEffectFlash As New Timer With {.Interval = 300}
 
@@ -196,11 +197,13 @@ Public Class Form2
         _isDQMode = False
         _flashVisible = True
         tmrEffectFlash.Start()
-        ' Each call starts its own 5-second clear of the effect text and flashing.
+        ' Each call starts its own 5-second clear of the effect text and flashing, which a later
+        ' best or DQ effect replaces.
         EffectCleanupAsync()
     End Sub
 
     Public Sub ShowDQEffect(col As Color, Optional msg As String = "ミスコース")
+        _effectCount += 1
         _isDQMode = True
         _effectText = msg '  文字列保持
         _effectColor = col
@@ -404,6 +407,11 @@ Public Class Form2
         picCanvas.Refresh()
     End Sub
 
+    Private Sub Form2_FormClosed(sender As Object, e As FormClosedEventArgs) Handles Me.FormClosed
+        ' The timers are not in components, so they are released here.
+        tmrEffectFlash.Dispose() : tmrAnim.Dispose() : tmrSplitHide.Dispose()
+    End Sub
+
     Private Sub Form2_Resize(sender As Object, e As EventArgs) Handles Me.Resize
         picCanvas.Invalidate()
         ' アスペクト比の維持はWM_SIZINGで行っているため、ここでの強制的なSizeのセットはしない
@@ -438,7 +446,8 @@ Public Class Form2
         If m.Msg = WM_NCHITTEST Then
             ' 端から一定範囲内ならリサイズ用のヒットテスト結果を返す
 
-            Dim p = Me.PointToClient(New Point(m.LParam.ToInt32() And &HFFFF, m.LParam.ToInt32() >> 16))
+            ' X and Y are signed 16-bit words, negative on a monitor left of or above the primary.
+            Dim p = Me.PointToClient(New Point(CInt(m.LParam.ToInt64() << 48 >> 48), CInt(m.LParam.ToInt64() << 32 >> 48)))
 
             Dim resizeArea As Integer = 15
             ' Edges are tested before the caption fallback, and corners are tested before plain
@@ -466,7 +475,7 @@ Public Class Form2
         End If
 
         If m.Msg = WM_SIZING Then
-            ' The new height is derived from the width only, and only Bottom is moved. For
+            ' The new height is derived from the width only, and Bottom (or Top) is moved. For
             ' example, a ratio of 810/481 ≈ 1.684 turns a width of 1000 into a height of CInt(1000
             ' / 1.684) = 594. Returning 1 tells Windows the rectangle was changed.
             Dim sizingRect = CType(Marshal.PtrToStructure(m.LParam, GetType(RECT)), RECT)
@@ -475,7 +484,12 @@ Public Class Form2
             If TargetAspectRatio = 0 Then TargetAspectRatio = Me.Width / Me.Height
             Dim newHeight As Integer = CInt(w / TargetAspectRatio)
 
-            sizingRect.Bottom = sizingRect.Top + newHeight
+            ' A top edge or corner (WMSZ_TOP 3 to WMSZ_TOPRIGHT 5) keeps the bottom in place.
+            If m.WParam.ToInt32() >= 3 AndAlso m.WParam.ToInt32() <= 5 Then
+                sizingRect.Top = sizingRect.Bottom - newHeight
+            Else
+                sizingRect.Bottom = sizingRect.Top + newHeight
+            End If
             Marshal.StructureToPtr(sizingRect, m.LParam, True)
             m.Result = New IntPtr(1)
             Return
@@ -551,7 +565,10 @@ Public Class Form2
     Private Async Sub EffectCleanupAsync()
         ' The await resumes on the UI thread's context, so the Invoke branch is normally not
         ' taken.
+        _effectCount += 1
+        Dim thisEffect As Integer = _effectCount
         Await Task.Delay(5000)
+        If thisEffect <> _effectCount Then Return
         tmrEffectFlash.Stop()
         _effectText = ""
         _flashVisible = False

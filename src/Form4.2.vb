@@ -182,10 +182,13 @@ Partial Public Class Form4
 
             ' Transparency is applied to a copy, so the resource image itself is left unchanged.
             Dim bmp As New Bitmap(image)
+            image.Dispose()
             ' Black pixels become transparent, and the black back color shows through them.
             bmp.MakeTransparent(Color.Black)
 
+            Dim oldImage As Image = chk.Image
             chk.Image = bmp
+            If oldImage IsNot Nothing Then oldImage.Dispose()
 
         Catch
             If chk.Checked Then

@@ -64,8 +64,8 @@ Partial Public Class Form4
 
         ' 最高記録タブの内容
         txtBestPhrase.Text = c.DisplayPhrase
-        ' The preview font is built at 12 pt whatever size is stored; EffectFontSize is written
-        ' back from this box's Font.Size on save.
+        ' The preview font is built at 12 pt whatever size is stored; the stored size is kept on
+        ' save.
         txtBestPhrase.Font = New Font(c.EffectFontName, 12, c.EffectFontStyle, GraphicsUnit.Point)
         ' FromArgb here pairs with ToArgb in SaveAndClose, so colours round-trip as one Integer.
         txtBestPhrase.ForeColor = Color.FromArgb(c.EffectFontColor)
@@ -131,10 +131,10 @@ Partial Public Class Form4
 
                     ' 反転設定
                     If chkInvertImage.Checked Then
-                        ' The preview always gets a clone, so disposing the preview never disposes
+                        ' The preview always gets its own copy, so disposing the preview never disposes
                         ' originalImage, which is kept to rebuild the preview when inversion is
                         ' toggled.
-                        picPreview.Image = InvertBitmap(CType(originalImage.Clone(), Bitmap))
+                        picPreview.Image = InvertBitmap(originalImage)
                     Else
                         picPreview.Image = CType(originalImage.Clone(), Bitmap)
                     End If
@@ -328,7 +328,6 @@ Partial Public Class Form4
         '最高記録設定 (従来タブ)
         c.DisplayPhrase = txtBestPhrase.Text
         c.EffectFontName = txtBestPhrase.Font.FontFamily.Name
-        c.EffectFontSize = CSng(txtBestPhrase.Font.Size)
         c.EffectFontStyle = txtBestPhrase.Font.Style
         c.EffectFontColor = txtBestPhrase.ForeColor.ToArgb()
 
@@ -352,12 +351,10 @@ Partial Public Class Form4
             c.FlyingFontColor = c.EffectFontColor
         Else
             c.DQFontName = txtDQPhrase.Font.FontFamily.Name
-            c.DQFontSize = CSng(txtDQPhrase.Font.Size)
             c.DQFontStyle = txtDQPhrase.Font.Style
             c.DQFontColor = txtDQPhrase.ForeColor.ToArgb()
 
             c.FlyingFontName = txtFlyingPhrase.Font.FontFamily.Name
-            c.FlyingFontSize = CSng(txtFlyingPhrase.Font.Size)
             c.FlyingFontStyle = txtFlyingPhrase.Font.Style
             c.FlyingFontColor = txtFlyingPhrase.ForeColor.ToArgb()
         End If
@@ -469,15 +466,22 @@ Partial Public Class Form4
                     _lastSelectedPath = ofd.FileName
                     If picPreview.Image IsNot Nothing Then picPreview.Image.Dispose()
                     If originalImage IsNot Nothing Then originalImage.Dispose()
+                    picPreview.Image = Nothing : originalImage = Nothing
 
-                    Using fs As New FileStream(_lastSelectedPath, FileMode.Open, FileAccess.Read)
-                        Using tempImg As Image = Image.FromStream(fs)
-                            originalImage = New Bitmap(tempImg.Width, tempImg.Height, Imaging.PixelFormat.Format32bppArgb)
-                            Using g As Graphics = Graphics.FromImage(originalImage)
-                                g.DrawImage(tempImg, 0, 0)
+                    Try
+                        Using fs As New FileStream(_lastSelectedPath, FileMode.Open, FileAccess.Read)
+                            Using tempImg As Image = Image.FromStream(fs)
+                                originalImage = New Bitmap(tempImg.Width, tempImg.Height, Imaging.PixelFormat.Format32bppArgb)
+                                Using g As Graphics = Graphics.FromImage(originalImage)
+                                    g.DrawImage(tempImg, 0, 0)
+                                End Using
                             End Using
                         End Using
-                    End Using
+                    Catch ex As Exception
+                        ' A file that can't be read as an image is dropped, as a cancel would be.
+                        chkSelectImage.Checked = False
+                        Return
+                    End Try
                     picPreview.Image = CType(originalImage.Clone(), Bitmap)
                     picPreview.SizeMode = PictureBoxSizeMode.Zoom
                     ' A newly chosen image always starts un-inverted; if the box was checked, its
@@ -515,7 +519,7 @@ Partial Public Class Form4
         If picPreview.Image IsNot Nothing AndAlso originalImage IsNot Nothing Then
             If picPreview.Image IsNot Nothing Then picPreview.Image.Dispose()
             If chkInvertImage.Checked Then
-                picPreview.Image = InvertBitmap(CType(originalImage.Clone(), Bitmap))
+                picPreview.Image = InvertBitmap(originalImage)
             Else
                 picPreview.Image = CType(originalImage.Clone(), Bitmap)
             End If

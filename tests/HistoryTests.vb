@@ -58,6 +58,21 @@ Public Class HistoryTests
     End Sub
 
     <Fact>
+    Public Sub EditingAnOldLineLeavesTheRunnerOnCourseAlone()
+        UiThread.Run(Sub()
+                         Dim f = MainFormWithRuns(0)
+                         f.btnStart.PerformClick()
+                         f.btnP1_Add.PerformClick()
+                         f.lstHistory.SelectedIndex = 0
+                         AnswerDialogs(Typed("5"), Typed("3"), Typed("2"))
+                         Raise(f.lstHistory, "OnDoubleClick", EventArgs.Empty)
+                         Assert.EndsWith(",タッチ: 3 ,転倒: 2", f.lstHistory.Items(0).ToString())
+                         f.btnStop.PerformClick()
+                         Assert.EndsWith(",タッチ: 1 ,転倒: 0", f.lstHistory.Items(0).ToString())
+                     End Sub)
+    End Sub
+
+    <Fact>
     Public Sub CsvSaveWritesEveryLineThenOffersTheReset()
         UiThread.Run(Sub()
                          Dim f = MainFormWithRuns()

@@ -105,6 +105,25 @@ Public Class RunTests
     End Sub
 
     <Fact>
+    Public Sub StopWhileTheResultShowsFinishesTheOverlappingRunner()
+        UiThread.Run(Sub()
+                         Dim f = MainForm()
+                         f.currentConfig.DisplayTimeSec = 5
+                         f.txtZekken.Text = "1"
+                         f.btnStart.PerformClick()
+                         Pump(300)
+                         f.txtZekken.Text = "2"
+                         f.btnStart.PerformClick()
+                         f.btnP1_Add.PerformClick()
+                         Pump(300)
+                         f.btnStop.PerformClick()
+                         f.btnStop.PerformClick()
+                         Assert.Equal(2, f.lstHistory.Items.Count)
+                         Assert.Matches("^ゼッケン: 2 ,タイム: [34]\.\d{3} ,.*,タッチ: 1 ,転倒: 0$", f.lstHistory.Items(0).ToString())
+                     End Sub)
+    End Sub
+
+    <Fact>
     Public Sub ModeTwoChosenOnTheModeTabStartsAndStopsWithStart()
         UiThread.Run(Sub()
                          Dim f = MainForm()
@@ -121,8 +140,17 @@ Public Class RunTests
                          Assert.True(PumpUntil(Function() f.btnStart.Text = "STOP( Space )"))
                          Assert.Equal("NO USE...", f.btnStop.Text)
                          Assert.False(f.btnStop.Enabled)
+                         f.currentConfig.DisplayTimeSec = 1
                          f.btnStart.PerformClick()
                          Assert.Equal(1, f.lstHistory.Items.Count)
+                         f.txtZekken.Text = "8"
+                         f.btnStart.PerformClick()
+                         Pump(100)
+                         f.txtZekken.Text = "9"
+                         f.btnStart.PerformClick()
+                         Assert.True(PumpUntil(Function() f.lblZekken.Text = "ゴール待ち:8"))
+                         f.btnStart.PerformClick()
+                         Assert.StartsWith("ゼッケン: 8 ,", f.lstHistory.Items(0).ToString())
                      End Sub)
     End Sub
 
@@ -142,6 +170,10 @@ Public Class RunTests
                          Pump(50)
                          f.btnSplit.PerformClick()
                          Assert.Matches("^-0\.\d{3}$", FieldOf(f.frm2, "_splitDiffText"))
+                         ' A runner who took over the clock after 65 seconds.
+                         GetType(Form1).GetField("swOffset", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).SetValue(f, TimeSpan.FromSeconds(65))
+                         f.btnSplit.PerformClick()
+                         Assert.Matches("^1:05\.\d{3}$", FieldOf(f.frm2, "_splitTimeText"))
                      End Sub)
     End Sub
 End Class

@@ -84,7 +84,7 @@ Public Class SettingsTests
 
                          s.btnApply.PerformClick()
                          Dim saved = AppConfig.Load()
-                         Assert.Equal({chosen, colour.ToString()}, {saved.EffectFontName, saved.EffectFontColor.ToString()})
+                         Assert.Equal({chosen, colour.ToString(), "24"}, {saved.EffectFontName, saved.EffectFontColor.ToString(), saved.DQFontSize.ToString()})
                      End Sub)
     End Sub
 End Class

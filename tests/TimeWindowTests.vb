@@ -18,6 +18,8 @@ Public Class TimeWindowTests
                          f.btnDisqualified.PerformClick()
                          Assert.True(CBool(FieldOf(w, "_isDQMode")))
                          Assert.Equal("ミスコース", FieldOf(w, "_effectText"))
+                         Pump(5200)
+                         Assert.Equal("ミスコース", FieldOf(w, "_effectText"))
 
                          f.btnOpenConfig.PerformClick()
                          Dim s = Application.OpenForms.OfType(Of Form4)().Last()
