@@ -8,9 +8,9 @@ Partial Public Class Form1
     Private Sub pnlTitleBar_MouseDown(sender As Object, e As MouseEventArgs) Handles pnlTitleBar.MouseDown
         If e.Button = MouseButtons.Left Then
             ReleaseCapture()
-            ' ReleaseCapture hands the mouse back, and wParam 2 (HTCAPTION) makes Windows treat
-            ' the press as a title-bar drag, so the borderless form can be moved from this panel.
-            SendMessage(Me.Handle, WM_NCLBUTTONDOWN, 2, 0)
+            ' ReleaseCapture hands the mouse back, and HT_CAPTION makes Windows treat the press as
+            ' a title-bar drag, so the borderless form can be moved from this panel.
+            SendMessage(Me.Handle, WM_NCLBUTTONDOWN, HT_CAPTION, 0)
         End If
     End Sub
 

@@ -644,9 +644,9 @@ Partial Public Class Form4
     Private Sub Panel1_MouseDown(sender As Object, e As MouseEventArgs) Handles Panel1.MouseDown
         If e.Button = MouseButtons.Left Then
             ReleaseCapture()
-            ' Releasing capture and sending a non-client button-down with hit-test 2 (caption)
-            ' makes dragging Panel1 move the window like a title bar.
-            SendMessage(Me.Handle, WM_NCLBUTTONDOWN, 2, 0)
+            ' Releasing capture and sending a non-client button-down with HT_CAPTION makes
+            ' dragging Panel1 move the window like a title bar.
+            SendMessage(Me.Handle, WM_NCLBUTTONDOWN, HT_CAPTION, 0)
         End If
     End Sub
 
