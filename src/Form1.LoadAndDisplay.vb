@@ -302,7 +302,7 @@ Partial Public Class Form1
             isJustSwapped = True ' 守り発動
             ' Redraw of the main label stays off until StopMeasure turns it back on near its end.
             ' Every path between must reach that point, or the label stops painting.
-            SendMessage(lblMainDisplay.Handle, WM_SETREDRAW, IntPtr.Zero, IntPtr.Zero)
+            SendMessage(lblMainDisplay.Handle, WM_SETREDRAW, 0, 0)
             sw.Stop()
             PlayUnifiedSE() 'SE鳴らす
 
@@ -424,7 +424,7 @@ Partial Public Class Form1
 
             UpdatePenaltyDisplay()
             UpdateButtonStates()
-            SendMessage(lblMainDisplay.Handle, WM_SETREDRAW, CType(1, IntPtr), IntPtr.Zero) ' 再描画許可
+            SendMessage(lblMainDisplay.Handle, WM_SETREDRAW, 1, 0) ' 再描画許可
             lblMainDisplay.Refresh() ' ここで手動描画
             isJustSwapped = False
 

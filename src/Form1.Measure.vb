@@ -126,7 +126,7 @@ Partial Public Class Form1
         ' method has no early return, so the two calls always pair up.
         isJustSwapped = True
         '描画停止
-        SendMessage(lblMainDisplay.Handle, WM_SETREDRAW, IntPtr.Zero, IntPtr.Zero)
+        SendMessage(lblMainDisplay.Handle, WM_SETREDRAW, 0, 0)
 
         '描画停止ここまで
         ' 1. 物理的にストップ
@@ -246,7 +246,7 @@ Partial Public Class Form1
         UpdatePenaltyDisplay()
         UpdateButtonStates()
         ' 描画再開
-        SendMessage(lblMainDisplay.Handle, WM_SETREDRAW, New IntPtr(1), IntPtr.Zero)
+        SendMessage(lblMainDisplay.Handle, WM_SETREDRAW, 1, 0)
         lblMainDisplay.Refresh()
         isJustSwapped = False
 
@@ -521,7 +521,7 @@ Partial Public Class Form1
         '描画処理負担軽減のためウィンドウメッセージの送信フラグ
         isJustSwapped = True
         '描画停止
-        SendMessage(lblMainDisplay.Handle, WM_SETREDRAW, IntPtr.Zero, IntPtr.Zero)
+        SendMessage(lblMainDisplay.Handle, WM_SETREDRAW, 0, 0)
 
         ' 1回目: 計測状態と計測時間のリセット
         ' 2回目かつ1回目が走っている場合: 2回目以降のオーバーラップスタート
@@ -552,7 +552,7 @@ Partial Public Class Form1
             PlayUnifiedSE() ' セカンドスタート音
         End If
         '描画再開
-        SendMessage(lblMainDisplay.Handle, WM_SETREDRAW, New IntPtr(1), IntPtr.Zero)
+        SendMessage(lblMainDisplay.Handle, WM_SETREDRAW, 1, 0)
         lblMainDisplay.Refresh() ' 再描画命令（UI更新の最終保険）
         isJustSwapped = False
     End Sub
@@ -571,7 +571,7 @@ Partial Public Class Form1
             '描画処理の軽減
             isJustSwapped = True
             '描画処理軽減
-            SendMessage(lblMainDisplay.Handle, WM_SETREDRAW, IntPtr.Zero, IntPtr.Zero)
+            SendMessage(lblMainDisplay.Handle, WM_SETREDRAW, 0, 0)
             '計測方法に左右されず（オーバーラップスタートの場合に限る）
             ' 0. 状態リセット判定：
             ' 停止中（タイム表示中）は、新規計測開始としてすべてを初期化
@@ -645,7 +645,7 @@ Partial Public Class Form1
             PlayUnifiedSE()
 
             '描画を再開する
-            SendMessage(lblMainDisplay.Handle, WM_SETREDRAW, New IntPtr(1), IntPtr.Zero)
+            SendMessage(lblMainDisplay.Handle, WM_SETREDRAW, 1, 0)
 
             lblMainDisplay.Refresh() ' 再描画命令（UI更新の最終保険）
 
