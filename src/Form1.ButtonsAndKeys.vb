@@ -200,7 +200,7 @@ Partial Public Class Form1
             ' ends at 8 pt. For example, text that first fits at 40 pt takes 9 measurements.
             While maxFontSize > 8
                 Using f = New Font(tb.Font.FontFamily, maxFontSize)
-                    If g.MeasureString(tb.Text, f).Width < (tb.Width - APPCOMMAND_VOLUME_UP) Then Exit While
+                    If g.MeasureString(tb.Text, f).Width < (tb.Width - 10) Then Exit While
                     maxFontSize -= 1
                 End Using
             End While
