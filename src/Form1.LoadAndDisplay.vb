@@ -39,10 +39,9 @@ Partial Public Class Form1
         currentConfig = AppConfig.Load()
 
         ' ★ファイルが存在しない場合の特別処理（初回起動時）のみ
-        Dim exePath = FileName
         ' A missing file marks the first start. Save below creates it, so later starts skip these
         ' defaults.
-        If Not IO.File.Exists(exePath) Then
+        If Not IO.File.Exists(FileName) Then
             currentConfig.MeasureModeIndex = 0 '★ 初回起動時のみ0クリア
             currentConfig.ShowOnStopOnly = False
             currentConfig.Save() ' 初期ファイルを作成
