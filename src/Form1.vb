@@ -4,7 +4,6 @@ Imports System.Diagnostics
 Imports System.Windows.Forms.VisualStyles.VisualStyleElement.ProgressBar
 Imports System.Net.Http
 Imports System.Net.Http.Headers
-Imports System.Text.Json
 Imports System.Xml.Serialization
 
 <Global.Microsoft.VisualBasic.CompilerServices.DesignerGenerated()>

@@ -1,5 +1,4 @@
 Imports System.Net.Mail
-Imports System.Text.Json
 Imports Microsoft.VisualBasic.FileIO
 Imports System.Net.Http
 Imports ラップタイマー.Form4
