@@ -248,12 +248,12 @@ Partial Public Class Form1
     Protected Overrides Function ProcessCmdKey(ByRef msg As Message, keyData As Keys) As Boolean
         ' Masking with Keys.KeyCode drops the Shift, Ctrl and Alt bits, so a hotkey fires whatever
         ' modifiers are held.
-        Dim keyValue = CInt(keyData) And Keys.KeyCode
+        Dim keyValue = keyData And Keys.KeyCode
         Dim targetBtn As Button = Nothing
         With currentConfig
             ' Select Case takes the first match, so if two actions share a key, only the one
             ' listed earlier here fires.
-            Select Case CType(keyValue, Keys)
+            Select Case keyValue
                 Case .StartKey : targetBtn = btnStart
                 Case .StopKey : targetBtn = btnStop
                 Case .TentouKey : targetBtn = btnTentou
