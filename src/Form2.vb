@@ -270,7 +270,7 @@ Public Class Form2
 
                 ' 描画書き出し位置の調整（右上を基準にオフセットを微調整します）
                 Dim xPos As Single = picCanvas.Width * 1.045F
-                Dim yPos As Single = 0 + 20
+                Dim yPos As Single = 20
 
                 g.TranslateTransform(xPos, yPos)
                 g.ScaleTransform(scaleX, scaleY)
